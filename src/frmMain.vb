@@ -100,13 +100,13 @@ Public Class frmMain
 
 
     ''' <summary>
-    ''' This returns the text after the last backslash. A string without a backslash is returned
-    ''' whole, because LastIndexOf gives -1.
+    ''' This returns the text after the last directory separator (a backslash on Windows). A string
+    ''' without one is returned whole, because LastIndexOf gives -1.
     ''' </summary>
     Private Function GetFolderName(ByVal temp As String)
         Dim ret As String
         Dim temp2 As Integer
-        temp2 = temp.LastIndexOf("\")
+        temp2 = temp.LastIndexOf(Path.DirectorySeparatorChar)
         ret = temp.Substring(temp2 + 1)
         Return ret
     End Function
