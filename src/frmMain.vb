@@ -115,9 +115,9 @@ Public Class frmMain
     Private Sub lstDirs_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstDirs.SelectedIndexChanged
         ' Each selection goes one folder deeper, and LevelsUp records that step so that Up one
         ' level never climbs above T3Dir.
+        If lstDirs.SelectedIndex = -1 Then Exit Sub
         CurrentDir &= "\" & lstDirs.Items(lstDirs.SelectedIndex)
-        LoadFolders()
-        LoadFiles()
+        If LoadFolders() = True Then LoadFiles()
         LevelsUp += 1
         cmdUpOne.Enabled = True
     End Sub
@@ -131,8 +131,7 @@ Public Class frmMain
         CurrentDir = CurrentDir.Remove(temp)
         LevelsUp -= 1
         If LevelsUp = 0 Then cmdUpOne.Enabled = False
-        LoadFolders()
-        LoadFiles()
+        If LoadFolders() = True Then LoadFiles()
     End Sub
 
 
@@ -146,7 +145,9 @@ Public Class frmMain
             If answer = MsgBoxResult.Yes Then
                 lstSelectedDirs.Add(CurrentDir)
                 lstWork.Items.Add(lstFiles.Items(lstFiles.SelectedIndex))
-                cmdConvert.Enabled = True
+                If Len(T3Dir) > 0 And Len(WorkingDir) > 0 Then
+                    cmdConvert.Enabled = True
+                End If
             End If
         Else
             lstSelectedDirs.Add(CurrentDir)
@@ -178,7 +179,7 @@ Public Class frmMain
     End Sub
 
     Private Sub cmdRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRemove.Click
-        If lstWork.SelectedIndex = -1 Then Exit Sub
+        If lstWork.SelectedIndex = -1 Or WorkHorse.IsBusy Then Exit Sub
         ' The folder entry is removed first, because removing the list item changes SelectedIndex.
         lstSelectedDirs.RemoveAt(lstWork.SelectedIndex)
         lstWork.Items.RemoveAt(lstWork.SelectedIndex)
@@ -186,6 +187,7 @@ Public Class frmMain
     End Sub
 
     Private Sub cmdClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClear.Click
+        If WorkHorse.IsBusy Then Exit Sub
         Dim answer As MsgBoxResult
         answer = MsgBox("Are you sure?", MsgBoxStyle.YesNo, "SMImport")
         If answer = MsgBoxResult.Yes Then
@@ -215,9 +217,11 @@ Public Class frmMain
             cmdConvert.Enabled = False
             Exit Sub
         End If
+        ' RunWorkerAsync raises InvalidOperationException while a previous run is still busy.
+        If WorkHorse.IsBusy Then Exit Sub
         progWork.Value = 0
         DebugText.Text = ""
-        ' RunWorkerAsync raises InvalidOperationException while a previous run is still busy.
+        TextureRefs.Clear()
         WorkHorse.RunWorkerAsync()   'all the heavy lifting is done in the WorkHorse's DoWork procedure! FINALLY A CODING SOLUTION START AN INDEPENDENT THREAD
         cmdCancel.Enabled = True
     End Sub
@@ -385,6 +389,8 @@ again:
                 Catch ex2 As Exception
                     WorkHorse.ReportProgress(0, "An unexpected error occured during smart truncation:" & vbNewLine & ex2.Message)
                 End Try
+            ElseIf System.IO.File.Exists(WorkingDir & "\" & RefFileName & ".dds") Then
+                WorkHorse.ReportProgress(0, "Conflict in output dir: " & NewName & ".dds...")
             End If
         Catch ex As Exception
             WorkHorse.ReportProgress(0, "An unexpected error occured in smart truncation:" & vbNewLine & ex.Message)
@@ -430,7 +436,7 @@ again:
                 TimToE(lstSelectedDirs(i) & "\" & lstWork.Items(i))
                 ' The .e file is read from the startup folder, where TimToE left the converted
                 ' copy.
-                RetrieveTextures(Application.StartupPath & "\" & Replace(lstWork.Items(i), ".tim", ".e"))
+                RetrieveTextures(Application.StartupPath & "\" & Replace(lstWork.Items(i), ".tim", ".e", Compare:=CompareMethod.Text))
                 WorkHorse.ReportProgress(CInt(50 * (i + 1) / lstWork.Items.Count), "none")
             Next
             ' Truncation only touches names that RetrieveTextures recorded in TextureRefs, so
@@ -477,14 +483,14 @@ again:
         filename &= ".3ds"
         Try
             File.Move(Application.StartupPath & "\" & filename, WorkingDir & "\" & filename)
-        Catch ex As IO.IOException
+        Catch ex As IO.IOException When File.Exists(Application.StartupPath & "\" & filename)
             If optOverwrite.Checked Then
                 WorkHorse.ReportProgress(0, "Overwriting 3DS file " & filename & "...")
                 File.Delete(WorkingDir & "\" & filename)
                 Try
                     File.Move(Application.StartupPath & "\" & filename, WorkingDir & "\" & filename)
                 Catch ex2 As Exception
-                    WorkHorse.ReportProgress(0, "An error occured writing 3DS file to output directory." & vbNewLine & ex.Message)
+                    WorkHorse.ReportProgress(0, "An error occured writing 3DS file to output directory." & vbNewLine & ex2.Message)
                 End Try
             Else
                 WorkHorse.ReportProgress(0, "Conflict in output dir: " & filename & "...")

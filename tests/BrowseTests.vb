@@ -21,6 +21,12 @@ Public Class BrowseTests
         Assert.Equal({"Crates"}, form.lstDirs.Items.Cast(Of String)())
         Assert.Empty(form.lstFiles.Items)
         Assert.False(form.cmdUpOne.Enabled)
+
+        ' A folder that is gone when chosen shows the error message and lists nothing.
+        Directory.Delete(Path.Combine(meshes, "Crates"), True)
+        CloseNextDialog()
+        form.lstDirs.SelectedIndex = 0
+        Assert.Empty(form.lstDirs.Items)
         form.Close()
     End Sub
 

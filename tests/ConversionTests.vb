@@ -4,13 +4,14 @@ Public Class ConversionTests
 
     ''' <summary>
     ''' Two meshes on the work list: crate names stonewall_01 and rock, wall names stonewall_02 and
-    ''' a texture that the textures folder lacks.
+    ''' a texture that the textures folder lacks. Crate's extension is upper case, as LoadFiles
+    ''' accepts it.
     ''' </summary>
     Public Sub New()
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         Dim game As String = MakeGameFolder()
         Dim meshes As String = Path.Combine(game, "CONTENT", "T3", "StaticMeshes")
-        File.WriteAllLines(Path.Combine(meshes, "crate.tim"), {"HEADER", "MATERIALS{", "0,""wall"",TMAP ""stonewall_01.bmp"",1", "1,""rock"",TMAP ""rock.bmp"",1", "}"})
+        File.WriteAllLines(Path.Combine(meshes, "crate.TIM"), {"HEADER", "MATERIALS{", "0,""wall"",TMAP ""stonewall_01.bmp"",1", "1,""rock"",TMAP ""rock.bmp"",1", "}"})
         File.WriteAllLines(Path.Combine(meshes, "wall.tim"), {"HEADER", "MATERIALS{", "0,""wall"",TMAP ""stonewall_02.bmp"",1", "1,""gone"",TMAP ""missing.bmp"",1", "}"})
         For Each texture As String In {"stonewall_01", "stonewall_02", "rock"}
             File.WriteAllText(Path.Combine(game, "CONTENT", "T3", "Textures", texture & ".dds"), texture)
@@ -18,7 +19,7 @@ Public Class ConversionTests
         Form = OpenForm()
         ChooseFolder(Form, Form.cmdSetT3, game)
         ChooseFolder(Form, Form.cmdSetOutput, Output)
-        For Each mesh As String In {"crate.tim", "wall.tim"}
+        For Each mesh As String In {"crate.TIM", "wall.tim"}
             Form.lstFiles.SelectedItem = mesh
             Form.cmdAdd.PerformClick()
         Next
@@ -64,6 +65,14 @@ Public Class ConversionTests
         Assert.Equal("older", File.ReadAllText(Path.Combine(Output, "wall.3ds")))
         Assert.True(File.Exists(Path.Combine(Output, "stonewall_01.dds")))
         Assert.Contains("stonewall_01.bmp" & vbNullChar, MapsIn("crate.3ds"))
+    End Sub
+
+    <Fact>
+    Public Sub ConvertAgainWhileRunningIsIgnored()
+        Form.cmdConvert.PerformClick()
+        Convert()
+        Assert.Contains("Done!", Form.DebugText.Text)
+        Assert.True(File.Exists(Path.Combine(Output, "wall.3ds")))
     End Sub
 
     <Fact>

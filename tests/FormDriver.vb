@@ -13,13 +13,18 @@ Module FormDriver
     ''' </summary>
     Sub ChooseFolder(ByVal form As frmMain, ByVal button As Button, ByVal folder As String)
         form.FolderSelector.SelectedPath = folder
+        CloseNextDialog()
+        button.PerformClick()
+    End Sub
+
+    ''' <summary>Closes the dialog or message box that opens next.</summary>
+    Sub CloseNextDialog()
         Dim closer As New Timer With {.Interval = 100}
         AddHandler closer.Tick, Sub()
                                     closer.Stop()
                                     Application.OpenForms(Application.OpenForms.Count - 1).Close()
                                 End Sub
         closer.Start()
-        button.PerformClick()
     End Sub
 
     ''' <summary>A game folder holding CONTENT\T3\StaticMeshes and CONTENT\T3\Textures.</summary>
