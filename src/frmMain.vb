@@ -232,7 +232,7 @@ Public Class frmMain
     ''' </summary>
     Private Sub TimToE(ByVal filepath As String)
         Dim filename As String = Path.GetFileName(filepath)
-        Dim temp As Boolean = False
+        Dim retried As Boolean = False
         Dim TimToE As udtShellAndWait
         While True
             Try
@@ -246,9 +246,9 @@ Public Class frmMain
             Catch ex As IO.IOException
                 ' On the first IOException a leftover copy is deleted and the copy is retried
                 ' once. A second IOException gives up.
-                If Not temp Then
+                If Not retried Then
                     File.Delete(Application.StartupPath & "\" & filename)
-                    temp = True
+                    retried = True
                     Continue While
                 Else
                     WorkHorse.ReportProgress(0, "Files already exist in program directory and cannot be deleted for some reason. Please delete all TIM files in program directory and/or change access permissions.")
@@ -272,7 +272,7 @@ Public Class frmMain
         Dim ReadLines As String = reader.ReadToEnd()
         reader.Close()
         Dim lines() As String = Split(ReadLines, vbNewLine)
-        Dim temp As Boolean
+        Dim retried As Boolean
         ' ConvertToContent makes T3Dir always contain "CONTENT\", so InStr finds it. The path is
         ' cut just before it and the textures folder is appended. For example,
         ' "C:\Game\CONTENT\T3\StaticMeshes\Crates" gives "C:\Game\CONTENT\T3\Textures".
@@ -316,7 +316,7 @@ Public Class frmMain
                         fname = Replace(materialinfo(j), "TMAP ", "")
                         fname = Replace(fname, Chr(34), "")
                         fname = Replace(fname, "bmp", "dds")
-                        temp = False
+                        retried = False
                         While True
                             Try
                                 File.Copy(texturepath & "\" & fname, WorkingDir & "\" & fname)
@@ -334,9 +334,9 @@ Public Class frmMain
                                 If Not optMissing.Checked Then WorkHorse.ReportProgress(0, "Could not find a texture file:" & vbNewLine & fname)
                                 Exit While
                             Catch ex As IO.IOException
-                                If Not temp Then
+                                If Not retried Then
                                     File.Delete(WorkingDir & "\" & fname)
-                                    temp = True
+                                    retried = True
                                     Continue While
                                 Else
                                     WorkHorse.ReportProgress(0, "Files already exist in output directory and cannot be deleted because:" & vbNewLine & ex.Message)
@@ -363,14 +363,14 @@ Public Class frmMain
     Private Sub RenameFixRef(ByVal RefFileName As String, ByVal Index As Integer)
         If Len(RefFileName) <= 9 Then Exit Sub
         Dim NewName As String = Mid(RefFileName, 1, 7)
-        Dim temp As Integer
+        Dim counter As Integer
 again:
         For i = 0 To TextureRefs.Count - 1
             ' The entry's own index is skipped so that a name never collides with itself.
             If TextureRefs(i) = NewName And Not i = Index Then
-                NewName &= temp
-                temp += 1
-                If temp < 100 Then
+                NewName &= counter
+                counter += 1
+                If counter < 100 Then
                     GoTo again
                 Else
                     WorkHorse.ReportProgress(0, "Too many textures with similar names! Try importing less files at once.")
