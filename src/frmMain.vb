@@ -103,12 +103,8 @@ Public Class frmMain
     ''' This returns the text after the last directory separator (a backslash on Windows). A string
     ''' without one is returned whole, because LastIndexOf gives -1.
     ''' </summary>
-    Private Function GetFolderName(ByVal temp As String)
-        Dim ret As String
-        Dim temp2 As Integer
-        temp2 = temp.LastIndexOf(Path.DirectorySeparatorChar)
-        ret = temp.Substring(temp2 + 1)
-        Return ret
+    Private Function GetFolderName(ByVal folderpath As String)
+        Return folderpath.Substring(folderpath.LastIndexOf(Path.DirectorySeparatorChar) + 1)
     End Function
 
 
@@ -125,10 +121,8 @@ Public Class frmMain
 
     Private Sub cmdUpOne_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdUpOne.Click
         If LevelsUp <= 0 Then Exit Sub
-        Dim temp As Integer
         ' This drops the last path segment, undoing exactly one descent.
-        temp = CurrentDir.LastIndexOf("\")
-        CurrentDir = CurrentDir.Remove(temp)
+        CurrentDir = CurrentDir.Remove(CurrentDir.LastIndexOf("\"))
         LevelsUp -= 1
         If LevelsUp = 0 Then cmdUpOne.Enabled = False
         If LoadFolders() = True Then LoadFiles()
@@ -173,7 +167,7 @@ Public Class frmMain
     End Sub
 
     Private Sub lstFiles_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles lstFiles.KeyPress
-        If e.KeyChar = Microsoft.VisualBasic.ChrW(13) Then
+        If e.KeyChar = ControlChars.Cr Then
             lstFiles_DoubleClick(sender, e)
         End If
     End Sub
@@ -277,8 +271,7 @@ Public Class frmMain
         ' cut just before it and the textures folder is appended. For example,
         ' "C:\Game\CONTENT\T3\StaticMeshes\Crates" gives "C:\Game\CONTENT\T3\Textures".
         texturepath = T3Dir
-        Dim temp2 As Integer = InStr(texturepath, "CONTENT\")
-        texturepath = texturepath.Remove(temp2 - 1)
+        texturepath = texturepath.Remove(InStr(texturepath, "CONTENT\") - 1)
         texturepath &= "CONTENT\T3\Textures"
         If Not Directory.Exists(texturepath) Then
             WorkHorse.ReportProgress(0, "Textures directory doesn't seem to exist in T3 folder!")
@@ -322,8 +315,7 @@ Public Class frmMain
                                 File.Copy(texturepath & "\" & fname, WorkingDir & "\" & fname)
                                 ' Only textures that were actually copied are recorded, without
                                 ' their extension, for smart truncation.
-                                Dim temp3 As Integer = fname.LastIndexOf(".")
-                                fname = fname.Remove(temp3)
+                                fname = fname.Remove(fname.LastIndexOf("."))
                                 TextureRefs.Add(fname)
                             Catch ex As UnauthorizedAccessException
                                 WorkHorse.ReportProgress(0, "The program does not have permission to write to output folder. Please change this before proceeding.")
@@ -448,7 +440,7 @@ again:
                     WorkHorse.ReportProgress(50 + CInt(10 * (i + 1) / (TextureRefs.Count)), "none") 'changed to textureref count because it's 'no. of textures'
                 Next
             End If
-            For i = 0 To CInt(lstWork.Items.Count - 1)
+            For i = 0 To lstWork.Items.Count - 1
                 period = lstWork.Items(i).ToString.LastIndexOf(".")
                 filename = lstWork.Items(i).ToString.Remove(period)
                 If File.Exists(Application.StartupPath & "\" & filename & ".e") Then
@@ -478,8 +470,7 @@ again:
         ' The .e file is deleted here, so nothing after this point can still rewrite its texture
         ' names.
         File.Delete(filepath)
-        Dim temp As Integer = filename.LastIndexOf(".")
-        filename = filename.Remove(temp)
+        filename = filename.Remove(filename.LastIndexOf("."))
         filename &= ".3ds"
         Try
             File.Move(Application.StartupPath & "\" & filename, WorkingDir & "\" & filename)
