@@ -71,9 +71,9 @@ Public Class frmMain
 
     Private Sub LoadFiles()
         lstFiles.Items.Clear()
-        For Each File As String In Directory.EnumerateFiles(CurrentDir & "\")
-            If LCase(System.IO.Path.GetExtension(File)) = ".tim" Then
-                lstFiles.Items.Add(System.IO.Path.GetFileName(File))
+        For Each filepath As String In Directory.EnumerateFiles(CurrentDir & "\")
+            If LCase(System.IO.Path.GetExtension(filepath)) = ".tim" Then
+                lstFiles.Items.Add(System.IO.Path.GetFileName(filepath))
             End If
         Next
     End Sub
@@ -263,9 +263,9 @@ Public Class frmMain
         Dim fname As String
         Dim texturepath As String
         Dim reader As System.IO.StreamReader = File.OpenText(Efile)
-        Dim ReadLines As String = reader.ReadToEnd()
+        Dim filetext As String = reader.ReadToEnd()
         reader.Close()
-        Dim lines() As String = Split(ReadLines, vbNewLine)
+        Dim lines() As String = Split(filetext, vbNewLine)
         Dim retried As Boolean
         ' ConvertToContent makes T3Dir always contain "CONTENT\", so InStr finds it. The path is
         ' cut just before it and the textures folder is appended. For example,
@@ -390,12 +390,12 @@ again:
         End Try
         ' This must run before Eto3DS, which deletes each .e file after converting it. Replace is
         ' a plain substring swap over the whole file text.
-        For Each File As String In Directory.EnumerateFiles(Application.StartupPath)
-            If (LCase(System.IO.Path.GetExtension(File)) = ".e") Then
-                Dim filetext As String = System.IO.File.ReadAllText(File)
+        For Each Efile As String In Directory.EnumerateFiles(Application.StartupPath)
+            If (LCase(System.IO.Path.GetExtension(Efile)) = ".e") Then
+                Dim filetext As String = System.IO.File.ReadAllText(Efile)
                 filetext = Replace(filetext, TextureRefs(Index), NewName)
                 Try
-                    System.IO.File.WriteAllText(File, filetext)
+                    System.IO.File.WriteAllText(Efile, filetext)
                 Catch ex As System.IO.IOException
                     WorkHorse.ReportProgress(0, "Either your antivirus is really slow or something else is wrong." & vbNewLine & ex.Message)
                     WorkHorse.CancelAsync()
